@@ -161,6 +161,7 @@ Public Class Form1
             If serviceargument <> -1 Then
                 Form2.StatusBar.AppendText("Service mode ON" + vbCrLf)
                 SaveLogButton.Visible = True
+                LogsBox.Visible = True
                 NoExit = 1
             End If
 
@@ -1012,11 +1013,11 @@ Public Class Form1
                     Dim checksafe As Boolean = (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[Area.")
                     If (checksafe) Or (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[area.") Then
                         ' The area number is the text between "[Area." and the first "]" of the
-                        ' untrimmed line. Example: "[Area.012]" has "]" at index 9, so Mid(line,
-                        ' 7, 3) gives "012", which is 12. A header with leading spaces passes the
-                        ' trimmed test above but is cut at the wrong place, and Convert.ToInt32
-                        ' throws on any non-numeric text.
-                        area = Convert.ToInt32(Mid(lines2(i), 7, lines2(i).IndexOf("]") - 6))
+                        ' trimmed line. Example: "[Area.012]" has "]" at index 9, so Mid(line,
+                        ' 7, 3) gives "012", which is 12. Convert.ToInt32 throws on any
+                        ' non-numeric text.
+                        Dim header As String = lines2(i).Trim(ControlChars.Tab, " "c)
+                        area = Convert.ToInt32(Mid(header, 7, header.IndexOf("]") - 6))
                         If area > highestarea Then
                             highestarea = area
                         End If
@@ -1032,10 +1033,8 @@ Public Class Form1
                 For i As Integer = 0 To lines2.Length - 1
                     If (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "Layer=") Then
                         ' The layer number is everything after the first 6 characters of the
-                        ' untrimmed line. Example: "Layer=37" gives 37. An indented "Layer=" line
-                        ' is matched by the trimmed test but parsed from the wrong offset, and a
-                        ' non-numeric value throws.
-                        layer = Convert.ToInt32(Strings.Right(lines2(i), lines2(i).Length - 6))
+                        ' trimmed line. Example: "Layer=37" gives 37. A non-numeric value throws.
+                        layer = Convert.ToInt32(Mid(lines2(i).Trim(ControlChars.Tab, " "c), 7))
                         If layer > highestlayer Then
                             highestlayer = layer
                         End If
@@ -1150,7 +1149,7 @@ Public Class Form1
                     End If
 
                     'Title=Title=TALDELOR_LBP_FS2004
-                    If Array.IndexOf(lines2, "Title=Title=TALDELOR_LBP_" + platformLibrary) <> -1 Then
+                    If Array.IndexOf(lines2, "Title=Title=TALDELOR_LBP_" + platformLibrary) = -1 Then
                         Form2.StatusBar.AppendText("Could not find the Title=Title=TALDELOR_LBP_FS2004 in the scenery.cfg throwin error about that." + vbCrLf)
                         System.Windows.Forms.MessageBox.Show("This " + sceneryName + " scenery needs the Library Base installed Pack otherwise objects will be missing." + vbCrLf + "Please visit the website of WelreVik. You can download the Library Base Pack for free: " + vbCrLf + "http://support.example/freewarezone/library-base-pack/", "No Library Base Pack", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -1190,7 +1189,7 @@ Public Class Form1
                 For i As Integer = 0 To fsxCFG.Length - 1
                     Dim evalstring As String = fsxCFG(i)
                     If (Strings.Left(evalstring.Trim(ControlChars.Tab, " "c), 16)) = "MESH_RESOLUTION=" Then
-                        meshmin = Convert.ToInt32(Strings.Right(fsxCFG(i), fsxCFG(i).Length - 16))
+                        meshmin = Convert.ToInt32(Mid(evalstring.Trim(ControlChars.Tab, " "c), 17))
                         Form2.StatusBar.AppendText("The MESH_RESOLUTION value : " + meshmin.ToString + vbCrLf)
                     End If
                 Next
@@ -1289,7 +1288,7 @@ Public Class Form1
         End If
 
         ' Check how SimConnect.ini inform debugging is working
-        If dllName <> "" Then
+        If dllName <> "" AndAlso platformName <> "FS9" Then
             If My.Computer.FileSystem.FileExists(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect.ini") = False Then
                 Form2.StatusBar.AppendText("No SimConnect.ini file" + vbCrLf)
                 SimCheckBox.Checked = False
@@ -1319,12 +1318,12 @@ Public Class Form1
             End If
 
             ' Check the content of LHBP_log.ini
-            If My.Computer.FileSystem.FileExists(appDataRoot + "\Microsoft\FSX\LHBP_log.ini") = False Then
+            If My.Computer.FileSystem.FileExists(appDataRoot + "\WelreVik\LHBP_log.ini") = False Then
                 Form2.StatusBar.AppendText("No LHBP_log.ini file yet" + vbCrLf)
                 DllCheckBox.Checked = False
             Else
                 Form2.StatusBar.AppendText("LHBP_log.ini exist. Will be read." + vbCrLf)
-                Dim linesdll() As String = File.ReadAllLines(appDataRoot + "\Microsoft\FSX\LHBP_log.ini")
+                Dim linesdll() As String = File.ReadAllLines(appDataRoot + "\WelreVik\LHBP_log.ini")
                 ' The second line must hold the level, so a file with fewer than two lines throws.
                 ' Setting Checked to True here raises DllCheckBox_CheckedChanged, which rewrites
                 ' the logger ini.
@@ -1457,6 +1456,7 @@ Public Class Form1
 
         If platformName = "FS9" Then
             InformationBar.AppendText("FS9-es platform. Kihagyjuk az fsx.cfg ellenőrzést." + vbCrLf)
+            Exit Sub
         End If
 
         ' Check if the FSX.cfg exist
@@ -1477,7 +1477,7 @@ Public Class Form1
             ' Only the first TEXTURE_MAX_LOAD line is used. Without one, texturememorymax stays 0,
             ' which is below 2048, and texturememorymaxline stays 0.
             If (Strings.Left(evalstring.Trim(ControlChars.Tab, " "c), 17)) = "TEXTURE_MAX_LOAD=" Then
-                texturememorymax = Convert.ToInt32(Strings.Right(fsxCFG(i), fsxCFG(i).Length - 17))
+                texturememorymax = Convert.ToInt32(Mid(evalstring.Trim(ControlChars.Tab, " "c), 18))
                 InformationBar.AppendText("TEXTURE_MAX_LOAD= value: " + texturememorymax.ToString + vbCrLf)
                 texturememorymaxline = i
                 Exit For
