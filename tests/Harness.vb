@@ -22,14 +22,7 @@ Public MustInherit Class Harness
   Private ReadOnly answered As New List(Of Form)
 
   Sub New()
-    For Each hive In {Registry.LocalMachine, Registry.CurrentUser}
-      For Each key In {"Software\WelreVik", "Software\Microsoft\Microsoft Games", "Software\DovetailGames", "Software\Lockheed Martin", "Software\Microsoft\VisualStudio"}
-        hive.DeleteSubKeyTree(key, False)
-      Next
-    Next
-    For Each folder In {Common("Microsoft"), Common("Lockheed Martin"), Documents("Flight Simulator X Files"), Documents("Prepar3D v4 Files")}
-      If Directory.Exists(folder) Then Directory.Delete(folder, True)
-    Next
+    Clear()
     Directory.CreateDirectory(Temp)
     Environment.CurrentDirectory = Temp
     Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Temp, "AppData"))
@@ -42,6 +35,19 @@ Public MustInherit Class Harness
     If Form IsNot Nothing Then Form.Dispose()
     Environment.CurrentDirectory = Path.GetTempPath()
     Directory.Delete(Temp, True)
+    Clear()
+  End Sub
+
+  ''' <summary>Removes the registry values and shared folders that the tests lay out.</summary>
+  Private Shared Sub Clear()
+    For Each hive In {Registry.LocalMachine, Registry.CurrentUser}
+      For Each key In {"Software\WelreVik", "Software\Microsoft\Microsoft Games", "Software\DovetailGames", "Software\Lockheed Martin", "Software\Microsoft\VisualStudio"}
+        hive.DeleteSubKeyTree(key, False)
+      Next
+    Next
+    For Each folder In {Common("Microsoft"), Common("Lockheed Martin"), Documents("Flight Simulator X Files"), Documents("Prepar3D v4 Files")}
+      If Directory.Exists(folder) Then Directory.Delete(folder, True)
+    Next
   End Sub
 
   Protected Shared Function Common(folder As String) As String
@@ -98,6 +104,7 @@ Public MustInherit Class Harness
 
   ''' <summary>Creates Form1 and shows it, which runs the whole pass of Form1_Load.</summary>
   Protected Sub Start()
+    If Form IsNot Nothing Then Form.Dispose()
     Form = New CalraVia.Form1()
     ticker.Start()
     Form.Show()
@@ -109,19 +116,31 @@ Public MustInherit Class Harness
     End Get
   End Property
 
-  ''' <summary>scenery.cfg as the program left it, its line ends made LF.</summary>
-  Protected Function SceneryCfg() As String
-    Return File.ReadAllText(Path.Combine(SceneryDir, "scenery.cfg")).Replace(vbCr, "")
+  ''' <summary>A file as the program left it, its line ends made LF.</summary>
+  Protected Shared Function Text(file As String) As String
+    Return IO.File.ReadAllText(file).Replace(vbCr, "")
   End Function
 
-  ''' <summary>True once a program started in a child process has written the line to scenery.cfg.</summary>
-  Protected Function Has(line As String) As Boolean
-    Try
-      Return SceneryCfg().Contains(line)
-    Catch ex As IOException
-      Return False
-    End Try
+  Protected Function SceneryCfg() As String
+    Return Text(Path.Combine(SceneryDir, "scenery.cfg"))
   End Function
+
+  ''' <summary>Starts the built program in a child process in the working folder.</summary>
+  Protected Function Launch(Optional arguments As String = "") As Process
+    Return Process.Start(New ProcessStartInfo("mono", """" & GetType(CalraVia.Form1).Assembly.Location & """ " & arguments) With {.WorkingDirectory = Temp, .UseShellExecute = False})
+  End Function
+
+  ''' <summary>Waits until the condition holds, at most the given seconds; a file being rewritten counts as not yet.</summary>
+  Protected Shared Sub WaitUntil(condition As Func(Of Boolean), seconds As Integer)
+    Dim deadline = DateTime.Now.AddSeconds(seconds)
+    Do While DateTime.Now < deadline
+      Try
+        If condition() Then Return
+      Catch ex As IOException
+      End Try
+      Threading.Thread.Sleep(200)
+    Loop
+  End Sub
 
   Private Sub AnswerOpenForms(sender As Object, e As EventArgs)
     For Each shown In Application.OpenForms.Cast(Of Form).ToList()
