@@ -25,8 +25,8 @@ Public Class DllXmlTests
   End Sub
 
   <Theory>
-  <InlineData("<SimBase.Document>|  <Launch.Addon>|    <Name>Other.dll</Name>|  </Launch.Addon>|</SimBase.Document>",
-              "<SimBase.Document>|  <Launch.Addon>|#|  <Launch.Addon>|    <Name>Other.dll</Name>|  </Launch.Addon>|</SimBase.Document>")>
+  <InlineData("<SimBase.Document>|  <Launch.Addon>|    <Name>Other.dll</Name>|  </Launch.Addon>|  <Launch.Addon>|  </Launch.Addon>|</SimBase.Document>",
+              "<SimBase.Document>|  <Launch.Addon>|#|  <Launch.Addon>|    <Name>Other.dll</Name>|  </Launch.Addon>|  <Launch.Addon>|  </Launch.Addon>|</SimBase.Document>")>
   <InlineData("<SimBase.Document>|  <Descr>Launch</Descr>|</SimBase.Document>",
               "<SimBase.Document>|  <Descr>Launch</Descr>|  <Launch.Addon>|#|</SimBase.Document>")>
   Public Sub The_entry_goes_before_the_first_addon_or_the_closing_tag_with_a_backup(before As String, after As String)
