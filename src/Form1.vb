@@ -1471,11 +1471,11 @@ Public Class Form1
 
         Dim fsxCFG() As String = File.ReadAllLines(Path.Combine(dllXMLlocation, fsxCFGfile + ".cfg"))
         Dim texturememorymax As Integer
-        Dim texturememorymaxline As Integer
+        Dim texturememorymaxline As Integer = -1
         For i As Integer = 0 To fsxCFG.Length - 1
             Dim evalstring As String = fsxCFG(i)
             ' Only the first TEXTURE_MAX_LOAD line is used. Without one, texturememorymax stays 0,
-            ' which is below 2048, and texturememorymaxline stays 0.
+            ' which is below 2048, and texturememorymaxline stays -1.
             If (Strings.Left(evalstring.Trim(ControlChars.Tab, " "c), 17)) = "TEXTURE_MAX_LOAD=" Then
                 texturememorymax = Convert.ToInt32(Mid(evalstring.Trim(ControlChars.Tab, " "c), 18))
                 InformationBar.AppendText("TEXTURE_MAX_LOAD= value: " + texturememorymax.ToString + vbCrLf)
@@ -1497,8 +1497,16 @@ Public Class Form1
                 InformationBar.AppendText("Answer is: NO, file editing will be skipped." + vbCrLf)
             ElseIf valasz = Windows.Forms.DialogResult.Yes Then
                 InformationBar.AppendText("Answer is: YES, changing the file." + vbCrLf)
-                ' On Yes the line is set to exactly 2048, whatever it held. A backup is taken
-                ' before the original is deleted and rewritten.
+                ' On Yes the line is set to exactly 2048, whatever it held. Without one, a new
+                ' line goes right under [GRAPHICS], which is added at the end if missing. A backup
+                ' is taken before the original is deleted and rewritten.
+                If texturememorymaxline = -1 Then
+                    Dim cfgLines As New List(Of String)(fsxCFG)
+                    If Not cfgLines.Contains("[GRAPHICS]") Then cfgLines.Add("[GRAPHICS]")
+                    texturememorymaxline = cfgLines.IndexOf("[GRAPHICS]") + 1
+                    cfgLines.Insert(texturememorymaxline, "")
+                    fsxCFG = cfgLines.ToArray()
+                End If
                 fsxCFG(texturememorymaxline) = "TEXTURE_MAX_LOAD=2048"
 
 

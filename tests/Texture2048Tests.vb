@@ -6,7 +6,7 @@ Public Class Texture2048Tests
   End Function
 
   <Fact>
-  Public Sub Below_2048_answered_yes_becomes_2048_with_a_backup()
+  Public Sub Below_2048_or_missing_answered_yes_becomes_2048_with_a_backup()
     Dim before = "[GRAPHICS]" & vbCrLf & "  TEXTURE_MAX_LOAD=1024" & vbCrLf
     Ini("P3D4", "Texture2048", "")
     Lay("P3D4", cfg:=before)
@@ -14,6 +14,9 @@ Public Class Texture2048Tests
     Start()
     Assert.Equal("[GRAPHICS]" & vbLf & "TEXTURE_MAX_LOAD=2048" & vbLf, Text(Path.Combine(CfgDir, "Prepar3D.cfg")))
     Assert.Equal(before, File.ReadAllText(Directory.GetFiles(CfgDir, "Prepar3D_beforeWelreVikSample_*.cfg").Single()))
+    File.WriteAllText(Path.Combine(CfgDir, "Prepar3D.cfg"), "[TERRAIN]" & vbCrLf & "MESH_RESOLUTION=24" & vbCrLf & "[GRAPHICS]" & vbCrLf & "TEXT_SCALE=1" & vbCrLf)
+    Start()
+    Assert.Equal("[TERRAIN]" & vbLf & "MESH_RESOLUTION=24" & vbLf & "[GRAPHICS]" & vbLf & "TEXTURE_MAX_LOAD=2048" & vbLf & "TEXT_SCALE=1" & vbLf, Text(Path.Combine(CfgDir, "Prepar3D.cfg")))
   End Sub
 
   <Fact>
