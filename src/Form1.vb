@@ -1247,7 +1247,7 @@ Public Class Form1
         SaveFileDialog1.FileName = sceneryName + "_Activatorlog_" + most + ".log"
 
         SaveFileDialog1.InitialDirectory = "C:\TALDELOR_logs"
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         Dim SaveFileLog As New System.IO.StreamWriter(SaveFileDialog1.FileName)
         SaveFileLog.Write(Form2.StatusBar.Text)

@@ -147,7 +147,13 @@ Public MustInherit Class Harness
       If shown.Modal AndAlso Not answered.Contains(shown) Then
         answered.Add(shown)
         Captions.Add(shown.Text)
-        shown.DialogResult = Answer(shown.Text)
+        ' Answered OK, a form's accept button is clicked as a user would: a file dialog returns
+        ' OK only from its own Save button.
+        If Answer(shown.Text) = DialogResult.OK AndAlso shown.AcceptButton IsNot Nothing Then
+          shown.AcceptButton.PerformClick()
+        Else
+          shown.DialogResult = Answer(shown.Text)
+        End If
       End If
     Next
   End Sub
