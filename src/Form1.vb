@@ -48,12 +48,12 @@ Public Class Form1
     ''' Minute stamp (yyyyMMdd_HHmm) set once per run and used in every backup name and the saved
     ''' log name.
     ''' </summary>
-    Private most As String
+    Private launchStamp As String
     ''' <summary>
     ''' Twelve slots (0 to 11), one per line of a newly created dll.xml.
     ''' </summary>
     Private newDLLxml(11) As String
-    Private valasz As System.Windows.Forms.DialogResult
+    Private answer As System.Windows.Forms.DialogResult
     Private platformDocumentsDirectory As String
     ''' <summary>
     ''' 1 when the ini has a "library" line. Checked after scenery.cfg is written.
@@ -88,8 +88,8 @@ Public Class Form1
         InformationBar.AppendText("Initializing software " + VersionLabel.Text + vbCrLf + " " + vbCrLf)
 
         ' Taken once so every file written in this run carries the same stamp.
-        most = DateTime.Now.ToString("yyyyMMdd_HHmm")
-        Form2.StatusBar.AppendText("Program launched at (YearMonthDay_HourMinute) : " + most + vbCrLf)
+        launchStamp = DateTime.Now.ToString("yyyyMMdd_HHmm")
+        Form2.StatusBar.AppendText("Program launched at (YearMonthDay_HourMinute) : " + launchStamp + vbCrLf)
 
         ' The ini is looked up in the working directory, not the exe folder. Starting from another
         ' directory leads to error 420.
@@ -845,19 +845,19 @@ Public Class Form1
                         Form2.StatusBar.AppendText("No entry in dll.xml " + dllName + vbCrLf)
 
                         ' Copy the original dll.xml
-                        If My.Computer.FileSystem.FileExists(dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + most + ".xml") Then
+                        If My.Computer.FileSystem.FileExists(dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + launchStamp + ".xml") Then
                             ' If exist delete it
-                            My.Computer.FileSystem.DeleteFile(dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + most + ".xml")
-                            Form2.StatusBar.AppendText(dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + most + ".xml already existed. It has been deleted." + vbCrLf)
+                            My.Computer.FileSystem.DeleteFile(dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + launchStamp + ".xml")
+                            Form2.StatusBar.AppendText(dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + launchStamp + ".xml already existed. It has been deleted." + vbCrLf)
                         End If
 
-                        ' All backups from one run share the minute stamp in most, e.g.
-                        ' dll_beforeWelreVik + sceneryName + "_" + most + ".xml". CopyFile without
+                        ' All backups from one run share the minute stamp in launchStamp, e.g.
+                        ' dll_beforeWelreVik + sceneryName + "_" + launchStamp + ".xml". CopyFile without
                         ' the overwrite flag throws when the target exists, which is why a
                         ' same-named backup from a run in the same minute is deleted first.
-                        My.Computer.FileSystem.CopyFile(dllXMLlocation + "\dll.xml", dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + most + ".xml")
-                        Form2.StatusBar.AppendText("dll.xml was copied as : dll_beforeWelreVik" + sceneryName + "_" + most + ".xml" + vbCrLf)
-                        InformationBar.AppendText("dll.xml was copied as : dll_beforeWelreVik" + sceneryName + "_" + most + ".xml" + vbCrLf)
+                        My.Computer.FileSystem.CopyFile(dllXMLlocation + "\dll.xml", dllXMLlocation + "\dll_beforeWelreVik" + sceneryName + "_" + launchStamp + ".xml")
+                        Form2.StatusBar.AppendText("dll.xml was copied as : dll_beforeWelreVik" + sceneryName + "_" + launchStamp + ".xml" + vbCrLf)
+                        InformationBar.AppendText("dll.xml was copied as : dll_beforeWelreVik" + sceneryName + "_" + launchStamp + ".xml" + vbCrLf)
 
                         ' Find the <Launch.Addon> entry
 
@@ -995,15 +995,15 @@ Public Class Form1
                 ' If the scenery.cfg is not edited yet find the place to wirte there the scenery folder
 
                 ' Copy the original scenery.cfg
-                If My.Computer.FileSystem.FileExists(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg") Then
+                If My.Computer.FileSystem.FileExists(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg") Then
                     ' If exist delete it
-                    My.Computer.FileSystem.DeleteFile(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg")
-                    Form2.StatusBar.AppendText(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg already existed. It has been deleted." + vbCrLf)
+                    My.Computer.FileSystem.DeleteFile(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg")
+                    Form2.StatusBar.AppendText(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg already existed. It has been deleted." + vbCrLf)
                 End If
 
-                My.Computer.FileSystem.CopyFile(CFGDataRoot + "scenery.cfg", CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg")
-                Form2.StatusBar.AppendText("scenery.cfg was copied as : scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg" + vbCrLf)
-                InformationBar.AppendText("Backup of scenery.cfg was created as : scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg" + vbCrLf)
+                My.Computer.FileSystem.CopyFile(CFGDataRoot + "scenery.cfg", CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg")
+                Form2.StatusBar.AppendText("scenery.cfg was copied as : scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg" + vbCrLf)
+                InformationBar.AppendText("Backup of scenery.cfg was created as : scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg" + vbCrLf)
                 InformationBar.AppendText("Backup location of scenery cfg is: " + CFGDataRoot + vbCrLf)
 
                 ' Find the highest Area number
@@ -1244,7 +1244,7 @@ Public Class Form1
 
         SaveFileDialog1.Filter = "Log file|*.log"
         SaveFileDialog1.Title = "Save log..."
-        SaveFileDialog1.FileName = sceneryName + "_Activatorlog_" + most + ".log"
+        SaveFileDialog1.FileName = sceneryName + "_Activatorlog_" + launchStamp + ".log"
 
         SaveFileDialog1.InitialDirectory = "C:\TALDELOR_logs"
         If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
@@ -1298,14 +1298,14 @@ Public Class Form1
 
                 'First destroy any previously left backup
                 ' If exist delete it
-                If My.Computer.FileSystem.FileExists(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect_beforeLHSlog" + most + ".ini") Then
+                If My.Computer.FileSystem.FileExists(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect_beforeLHSlog" + launchStamp + ".ini") Then
                     Form2.StatusBar.AppendText("A backup already exist. Will be deleted (same name conflict)" + vbCrLf)
-                    My.Computer.FileSystem.DeleteFile(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect_beforeLHSlog" + most + ".ini")
+                    My.Computer.FileSystem.DeleteFile(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect_beforeLHSlog" + launchStamp + ".ini")
                 End If
 
                 'Copy and delete the SimConnect.ini
-                My.Computer.FileSystem.CopyFile(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect.ini", Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect_beforeLHSlog" + most + ".ini")
-                ' The user's SimConnect.ini is saved as SimConnect_beforeLHSlog + most + ".ini"
+                My.Computer.FileSystem.CopyFile(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect.ini", Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, platformDocumentsDirectory) + "\SimConnect_beforeLHSlog" + launchStamp + ".ini")
+                ' The user's SimConnect.ini is saved as SimConnect_beforeLHSlog + launchStamp + ".ini"
                 ' and then deleted, so the checkbox starts from a known unchecked state.
                 Form2.StatusBar.AppendText("Created a SimConnect.ini with name of SimConnect_beforeLHSlog.ini" + vbCrLf)
 
@@ -1361,33 +1361,33 @@ Public Class Form1
         Form2.StatusBar.AppendText(vbCrLf + "---------- SCENERY.CFG END -----------" + vbCrLf)
 
         ' Find the Local=Addon Scenery folder in scenery.cfg
-        Dim oroshelyensor As Integer = Array.IndexOf(lines2, "Local=Addon Scenery\" + folderName)
+        Dim localLine As Integer = Array.IndexOf(lines2, "Local=Addon Scenery\" + folderName)
 
         ' Now check what is the line of the local folder in scenery.cfg
-        If oroshelyensor <> -1 Then
-            Form2.StatusBar.AppendText("The Local=Addon Scenery\" + folderName + " entry exist in the following line : " & oroshelyensor & ". Will be deleted." + vbCrLf)
+        If localLine <> -1 Then
+            Form2.StatusBar.AppendText("The Local=Addon Scenery\" + folderName + " entry exist in the following line : " & localLine & ". Will be deleted." + vbCrLf)
             ' Copy the original scenery.cfg
-            If My.Computer.FileSystem.FileExists(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg") Then
+            If My.Computer.FileSystem.FileExists(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg") Then
                 ' If exist delete it
-                My.Computer.FileSystem.DeleteFile(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg")
-                InformationBar.AppendText(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg already existed. It has been deleted." + vbCrLf)
+                My.Computer.FileSystem.DeleteFile(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg")
+                InformationBar.AppendText(CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg already existed. It has been deleted." + vbCrLf)
             End If
 
-            My.Computer.FileSystem.CopyFile(CFGDataRoot + "scenery.cfg", CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg")
-            Form2.StatusBar.AppendText("Backup was created of scenery.cfg as : scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg" + vbCrLf)
-            InformationBar.AppendText("Backup is scenery cfg was created as : scenery_beforeWelreVik" + sceneryName + "_" + most + ".cfg" + vbCrLf)
+            My.Computer.FileSystem.CopyFile(CFGDataRoot + "scenery.cfg", CFGDataRoot + "scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg")
+            Form2.StatusBar.AppendText("Backup was created of scenery.cfg as : scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg" + vbCrLf)
+            InformationBar.AppendText("Backup is scenery cfg was created as : scenery_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg" + vbCrLf)
             InformationBar.AppendText("Backup location of scenery cfg is: " + CFGDataRoot + vbCrLf)
 
             Dim indexstart As Integer = 1
-            Dim firsthelye As Integer
-            Dim utolsohely As Integer = 0
+            Dim blockStart As Integer
+            Dim blockEnd As Integer = 0
             Dim i As Integer
             Do
                 'Searching for the first [Area. lines before the specific block 
                 'Option1 if the [Area. is toward the end of file
                 'Option2 if the [Area. is toward the start of file
-                If (Strings.Left(lines2(oroshelyensor - indexstart), 5) = "[Area" Or Strings.Left(lines2(oroshelyensor - indexstart), 5) = "[area") Then
-                    firsthelye = oroshelyensor - indexstart
+                If (Strings.Left(lines2(localLine - indexstart), 5) = "[Area" Or Strings.Left(lines2(localLine - indexstart), 5) = "[area") Then
+                    blockStart = localLine - indexstart
 
                     Exit Do
                 End If
@@ -1400,28 +1400,28 @@ Public Class Form1
             Dim notready As Integer = 0
             ' Walks forward from the Local= line itself (indexnext 1 is that line) until the next
             ' [Area header or the end of the array. Example: Local= at 50 and the next header at
-            ' 53 gives indexnext 4 and utolsohely 50+4-2 = 52. If no header follows, the block
+            ' 53 gives indexnext 4 and blockEnd 50+4-2 = 52. If no header follows, the block
             ' runs to the last line, Length-1.
             Dim indexnext As Integer = 1
             Do While notready = 0
                 'Searching for the next [Area. line after the specific block
                 'Option1 if the [Area. is coming after the specific block
                 'Option2 if the specific block is the last item in the scenery.cfg
-                If indexnext + oroshelyensor - 1 = lines2.Length Then
-                    utolsohely = lines2.Length - 1
+                If indexnext + localLine - 1 = lines2.Length Then
+                    blockEnd = lines2.Length - 1
                     notready = 1
-                ElseIf (Strings.Left(lines2(oroshelyensor + indexnext - 1), 5) = "[Area" Or Strings.Left(lines2(oroshelyensor + indexnext - 1), 5) = "[area") Then
-                    utolsohely = oroshelyensor + indexnext - 2
+                ElseIf (Strings.Left(lines2(localLine + indexnext - 1), 5) = "[Area" Or Strings.Left(lines2(localLine + indexnext - 1), 5) = "[area") Then
+                    blockEnd = localLine + indexnext - 2
                     notready = 1
                 End If
                 indexnext = indexnext + 1
             Loop
 
-            Form2.StatusBar.AppendText("Scenery.cfg content will be deleted from line : " & firsthelye & " to " & utolsohely & vbCrLf)
+            Form2.StatusBar.AppendText("Scenery.cfg content will be deleted from line : " & blockStart & " to " & blockEnd & vbCrLf)
             ' The block's lines are set to "" rather than removed, so scenery.cfg keeps its line
             ' count and the removed block leaves blank lines behind. Every other area keeps its
             ' number.
-            For i = firsthelye To utolsohely
+            For i = blockStart To blockEnd
                 lines2(i) = ""
             Next
 
@@ -1491,11 +1491,11 @@ Public Class Form1
             ' Values of 2048 and above need nothing. Below that the user is asked, and the file is
             ' changed only on Yes.
             InformationBar.AppendText("Throwing question about TEXTURE_MAX_LOAD change." + vbCrLf)
-            valasz = System.Windows.Forms.MessageBox.Show("Your " + platformName + " setting is currently " & texturememorymax & " maximum texture resolution. This HD Texture pack requires at least 2048 setting." + vbCrLf + " " + vbCrLf + "Shall I set your TEXTURE_MAX_LOAD line in your " + platformName + ".cfg?" + vbCrLf + "Select NO if you want to change it by yourself" + "If you do not change it you will have no benefit installing this texture pack" + vbCrLf + "For further details contact WelreVik : http://support.example/forum/", "Resolution setting", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            answer = System.Windows.Forms.MessageBox.Show("Your " + platformName + " setting is currently " & texturememorymax & " maximum texture resolution. This HD Texture pack requires at least 2048 setting." + vbCrLf + " " + vbCrLf + "Shall I set your TEXTURE_MAX_LOAD line in your " + platformName + ".cfg?" + vbCrLf + "Select NO if you want to change it by yourself" + "If you do not change it you will have no benefit installing this texture pack" + vbCrLf + "For further details contact WelreVik : http://support.example/forum/", "Resolution setting", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             ' Can there be conflict if both FSX and FSX-SE is installed together? Meaning the fsx.cfg can be saved in the same location in Windows 7?? The system does not know to store in FSX or FSX-SE folder.
-            If valasz = Windows.Forms.DialogResult.No Then
+            If answer = Windows.Forms.DialogResult.No Then
                 InformationBar.AppendText("Answer is: NO, file editing will be skipped." + vbCrLf)
-            ElseIf valasz = Windows.Forms.DialogResult.Yes Then
+            ElseIf answer = Windows.Forms.DialogResult.Yes Then
                 InformationBar.AppendText("Answer is: YES, changing the file." + vbCrLf)
                 ' On Yes the line is set to exactly 2048, whatever it held. Without one, a new
                 ' line goes right under [GRAPHICS], which is added at the end if missing. A backup
@@ -1511,15 +1511,15 @@ Public Class Form1
 
 
                 ' Backup at the first block
-                If My.Computer.FileSystem.FileExists(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + most + ".cfg") Then
+                If My.Computer.FileSystem.FileExists(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg") Then
                     ' If exist delete it
-                    My.Computer.FileSystem.DeleteFile(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + most + ".cfg")
-                    InformationBar.AppendText(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + most + ".cfg already existed. It has been deleted." + vbCrLf)
+                    My.Computer.FileSystem.DeleteFile(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg")
+                    InformationBar.AppendText(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg already existed. It has been deleted." + vbCrLf)
                 End If
 
 
-                My.Computer.FileSystem.CopyFile(dllXMLlocation + "\" + fsxCFGfile + ".cfg", dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + most + ".cfg")
-                InformationBar.AppendText(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + most + ".cfg" + vbCrLf)
+                My.Computer.FileSystem.CopyFile(dllXMLlocation + "\" + fsxCFGfile + ".cfg", dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg")
+                InformationBar.AppendText(dllXMLlocation + "\" + fsxCFGfile + "_beforeWelreVik" + sceneryName + "_" + launchStamp + ".cfg" + vbCrLf)
 
                 ' Delete the original fsx.cfg
                 My.Computer.FileSystem.DeleteFile(dllXMLlocation + "\" + fsxCFGfile + ".cfg")
