@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Imports System.Reflection
 
 ''' <summary>
-''' Main window of the configurator. Form1_Load does the whole install in one pass: it reads
+''' Main window of the configurator. Form1_Shown does the whole install in one pass: it reads
 ''' LHSprodact.ini, checks the registry, finds the simulator, edits dll.xml and scenery.cfg, then
 ''' checks the simulator .cfg. The fields below hold what that pass found, and the uninstall,
 ''' texture and log handlers read them afterwards.
@@ -81,7 +81,7 @@ Public Class Form1
     ''' Runs on Shown rather than Load, so the window is already visible when message boxes and the
     ''' folder dialog open. ExitButton starts disabled, and each exit path enables it again.
     ''' </summary>
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub Form1_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
 
         VersionLabel.Text = "v1.93 Build 20171101"
         Form2.StatusBar.AppendText("Initializing software " + VersionLabel.Text + vbCrLf + " " + vbCrLf)
@@ -179,8 +179,8 @@ Public Class Form1
                 NoExit = 1
             End If
 
-            Dim debuglogarguemnt As Integer = Array.IndexOf(lines, "logoption")
-            If debuglogarguemnt <> -1 Then
+            Dim logoptionargument As Integer = Array.IndexOf(lines, "logoption")
+            If logoptionargument <> -1 Then
                 Form2.StatusBar.AppendText("Log option ON" + vbCrLf)
                 NoExit = 1
                 logon()
@@ -982,14 +982,14 @@ Public Class Form1
 
 
             ' Find the Local=Addon Scenery folder in scenery.cfg
-            Dim folderlinedummy As Integer = Array.IndexOf(lines2, "Local=Addon Scenery\" + folderName)
+            Dim folderline As Integer = Array.IndexOf(lines2, "Local=Addon Scenery\" + folderName)
 
             ' Now check what is the line of the local folder in scenery.cfg
-            If folderlinedummy <> -1 Then
+            If folderline <> -1 Then
                 ' Reached only when a line equals "Local=Addon Scenery\" + folderName exactly,
                 ' spacing and case included. A repeat run therefore writes nothing. An entry
                 ' written any other way is not recognised.
-                Form2.StatusBar.AppendText("Already exist the  Local=Addon Scenery\" + folderName + " in the following line : " & folderlinedummy & ". Jumping to the nex task." + vbCrLf)
+                Form2.StatusBar.AppendText("Already exist the  Local=Addon Scenery\" + folderName + " in the following line : " & folderline & ". Jumping to the nex task." + vbCrLf)
                 ProgressBar1.Value = 40
             Else
                 ' If the scenery.cfg is not edited yet find the place to wirte there the scenery folder

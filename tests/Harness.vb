@@ -102,7 +102,7 @@ Public MustInherit Class Harness
     If cfg IsNot Nothing Then File.WriteAllText(Path.Combine(CfgDir, cfgName), cfg)
   End Sub
 
-  ''' <summary>Creates Form1 and shows it, which runs the whole pass of Form1_Load.</summary>
+  ''' <summary>Creates Form1 and shows it, which runs the whole pass of Form1_Shown.</summary>
   Protected Sub Start()
     If Form IsNot Nothing Then Form.Dispose()
     Form = New CalraVia.Form1()
