@@ -260,7 +260,7 @@ Public Class Form1
         '#### Take the application data location
 
         Form2.StatusBar.AppendText("AppData root: " + appDataRoot + vbCrLf)
-        Form2.StatusBar.AppendText("OSFullName :" + My.Computer.Info.OSFullName.ToString + vbCrLf)
+        Form2.StatusBar.AppendText("OSFullName :" + My.Computer.Info.OSFullName + vbCrLf)
 
         ' Is the program launched as administrator
         If My.User.IsInRole(ApplicationServices.BuiltInRole.Administrator) Then
@@ -830,8 +830,7 @@ Public Class Form1
                     ' on its line after trimming tabs and spaces, with the same case. If the name
                     ' occurs more than once, the last matching index is kept.
                     For i As Integer = 0 To linesdll.Length - 1
-                        Dim evalstring As String = linesdll(i)
-                        If (evalstring.Trim(ControlChars.Tab, " "c)) = "<Name>" + dllName + "</Name>" Then
+                        If linesdll(i).Trim(ControlChars.Tab, " "c) = "<Name>" + dllName + "</Name>" Then
                             dllnameheresame = i
                         End If
                     Next
@@ -865,8 +864,7 @@ Public Class Form1
                         ' The first <Launch.Addon> line is the insertion point. The new entry goes
                         ' in front of it, not at the end of the file.
                         For i As Integer = 0 To linesdll.Length - 1
-                            Dim evalstring As String = linesdll(i)
-                            If (evalstring.Trim(ControlChars.Tab, " "c)) = "<Launch.Addon>" Then
+                            If linesdll(i).Trim(ControlChars.Tab, " "c) = "<Launch.Addon>" Then
                                 plusline = i
                                 Exit For
                             End If
@@ -881,8 +879,7 @@ Public Class Form1
                             ' This search keeps the last </SimBase.Document> line, so the insert
                             ' goes above the final closing tag.
                             For i As Integer = 0 To linesdll.Length - 1
-                                Dim evalstring As String = linesdll(i)
-                                If (evalstring.Trim(ControlChars.Tab, " "c)) = "</SimBase.Document>" Then
+                                If linesdll(i).Trim(ControlChars.Tab, " "c) = "</SimBase.Document>" Then
                                     endline = i
                                 End If
                             Next
@@ -1010,8 +1007,7 @@ Public Class Form1
                 Dim highestarea As Integer = 0
                 Dim area As Integer = 0
                 For i As Integer = 0 To lines2.Length - 1
-                    Dim checksafe As Boolean = (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[Area.")
-                    If (checksafe) Or (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[area.") Then
+                    If (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[Area.") Or (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[area.") Then
                         ' The area number is the text between "[Area." and the first "]" of the
                         ' trimmed line. Example: "[Area.012]" has "]" at index 9, so Mid(line,
                         ' 7, 3) gives "012", which is 12. Convert.ToInt32 throws on any
@@ -1187,9 +1183,8 @@ Public Class Form1
                 ' This check never changes the file.
                 Dim meshmin As Integer
                 For i As Integer = 0 To fsxCFG.Length - 1
-                    Dim evalstring As String = fsxCFG(i)
-                    If (Strings.Left(evalstring.Trim(ControlChars.Tab, " "c), 16)) = "MESH_RESOLUTION=" Then
-                        meshmin = Convert.ToInt32(Mid(evalstring.Trim(ControlChars.Tab, " "c), 17))
+                    If Strings.Left(fsxCFG(i).Trim(ControlChars.Tab, " "c), 16) = "MESH_RESOLUTION=" Then
+                        meshmin = Convert.ToInt32(Mid(fsxCFG(i).Trim(ControlChars.Tab, " "c), 17))
                         Form2.StatusBar.AppendText("The MESH_RESOLUTION value : " + meshmin.ToString + vbCrLf)
                     End If
                 Next
@@ -1473,11 +1468,10 @@ Public Class Form1
         Dim texturememorymax As Integer
         Dim texturememorymaxline As Integer = -1
         For i As Integer = 0 To fsxCFG.Length - 1
-            Dim evalstring As String = fsxCFG(i)
             ' Only the first TEXTURE_MAX_LOAD line is used. Without one, texturememorymax stays 0,
             ' which is below 2048, and texturememorymaxline stays -1.
-            If (Strings.Left(evalstring.Trim(ControlChars.Tab, " "c), 17)) = "TEXTURE_MAX_LOAD=" Then
-                texturememorymax = Convert.ToInt32(Mid(evalstring.Trim(ControlChars.Tab, " "c), 18))
+            If Strings.Left(fsxCFG(i).Trim(ControlChars.Tab, " "c), 17) = "TEXTURE_MAX_LOAD=" Then
+                texturememorymax = Convert.ToInt32(Mid(fsxCFG(i).Trim(ControlChars.Tab, " "c), 18))
                 InformationBar.AppendText("TEXTURE_MAX_LOAD= value: " + texturememorymax.ToString + vbCrLf)
                 texturememorymaxline = i
                 Exit For
