@@ -1007,12 +1007,12 @@ Public Class Form1
                 Dim highestarea As Integer = 0
                 Dim area As Integer = 0
                 For i As Integer = 0 To lines2.Length - 1
-                    If (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[Area.") Or (Strings.Left(lines2(i).Trim(ControlChars.Tab, " "c), 6) = "[area.") Then
+                    Dim header As String = lines2(i).Trim(ControlChars.Tab, " "c)
+                    If (Strings.Left(header, 6) = "[Area.") Or (Strings.Left(header, 6) = "[area.") Then
                         ' The area number is the text between "[Area." and the first "]" of the
                         ' trimmed line. Example: "[Area.012]" has "]" at index 9, so Mid(line,
                         ' 7, 3) gives "012", which is 12. Convert.ToInt32 throws on any
                         ' non-numeric text.
-                        Dim header As String = lines2(i).Trim(ControlChars.Tab, " "c)
                         area = Convert.ToInt32(Mid(header, 7, header.IndexOf("]") - 6))
                         If area > highestarea Then
                             highestarea = area
